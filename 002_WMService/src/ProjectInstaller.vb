@@ -81,8 +81,8 @@ Imports Microsoft.Win32
         Try
             Dim sc As New ServiceController(WMService.WMPService.SVC_NAME)
             sc.Stop()
-            MyBase.Uninstall(savedState)
         Catch
         End Try
+        MyBase.Uninstall(savedState)
     End Sub
 End Class

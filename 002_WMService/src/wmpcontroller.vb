@@ -23,7 +23,7 @@ Public Class WMPController
     Public Shared frmMediaPlayback As frmMediaPlayback = New frmMediaPlayback
 
     Public Sub New()
-        If bolDebug Then
+        If bolDebug And sr Is Nothing Then
             sr = File.CreateText("debug.txt")
         End If
         If bolInteractive = False Then
