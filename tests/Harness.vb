@@ -44,6 +44,9 @@ Public Class ServiceProcess
                 Thread.Sleep(200)
             End Try
         Loop
+        ' Interactive, the tray is built after the channel opens; Mono's forms are not safe to
+        ' build on two threads at once, so the first call waits for it as a user would.
+        If interactive Then Thread.Sleep(2000)
     End Sub
 
     Public ReadOnly Property Running() As Boolean

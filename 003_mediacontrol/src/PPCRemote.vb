@@ -525,7 +525,7 @@ Public Class ppcremote
     Public Function CalcTime(ByVal intTime As Integer) As String
         Dim intMinutes As Integer
 
-        If intTime < 61 Then
+        If intTime < 60 Then
             If intTime < 10 Then
                 CalcTime = "00:0" + Trim(Str(intTime))
             Else

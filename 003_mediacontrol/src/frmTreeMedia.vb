@@ -269,7 +269,7 @@ Public Class frmTreeMedia
                      remote_player.PlayerPlayV2(strTemp, "", strTemp1)
                 End If
 
-            Case 0
+            Case 0, 6
                 remote_player.PlayerPlayV2(strTemp, tvMediaList.SelectedNode.Text, "")
 
 

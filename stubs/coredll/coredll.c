@@ -13,7 +13,8 @@ static int ignore_errors(Display *display, XErrorEvent *error)
 }
 
 /* The caption comes as ANSI characters with no terminator, so a window matches when its whole
- * title stands at the start of the caption; the longest such title wins. */
+ * title stands at the start of the caption and no more text follows it there; the longest such
+ * title wins. */
 int32_t FindWindow(const char *className, const char *windowName)
 {
     Display *display;
@@ -31,7 +32,8 @@ int32_t FindWindow(const char *className, const char *windowName)
             if (XFetchName(display, children[i], &title) && title != NULL) {
                 while (title[length] != '\0' && title[length] == windowName[length])
                     length++;
-                if (title[length] == '\0' && length > longest) {
+                if (title[length] == '\0' && (windowName[length] < ' ' || windowName[length] > '~') &&
+                    length > longest) {
                     longest = length;
                     found = children[i];
                 }
