@@ -15,10 +15,9 @@ Public Class ServiceProcess
     Public ReadOnly Proxy As New mediacontrol.wmremote.WMPControllerService
     Private ReadOnly host As Process
 
+
     Shared Sub New()
-        ' Once a SOAP client has run, Mono's ConfigurationSettings reads no appSettings here, so
-        ' WMPController in this process reads its settings first.
-        Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(GetType(WMService.WMPController).TypeHandle)
+        StartPlayerThread()
     End Sub
 
     Public Sub New(ByVal port As Integer, ByVal interactive As Boolean, Optional ByVal debug As Boolean = False)
@@ -80,6 +79,27 @@ Public Class ServiceCollection
 End Class
 
 Public Module Harness
+
+    Private playerThread As Thread
+
+    ''' <summary>
+    ''' As in the tray program, WMPController is first built on a thread that then runs a message
+    ''' loop for its playback window. This comes before any SOAP client runs here, since after one
+    ''' Mono's ConfigurationSettings reads no appSettings in this process.
+    ''' </summary>
+    Public Sub StartPlayerThread()
+        If playerThread IsNot Nothing Then Return
+        Dim ready As New ManualResetEvent(False)
+        playerThread = New Thread(
+            Sub()
+                Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(GetType(WMService.WMPController).TypeHandle)
+                ready.Set()
+                Application.Run()
+            End Sub)
+        playerThread.IsBackground = True
+        playerThread.Start()
+        ready.WaitOne()
+    End Sub
 
     Public Function Run(ByVal fileName As String, ByVal arguments As String, ByVal ParamArray environment() As String) As String
         Dim start As New ProcessStartInfo(fileName, arguments)

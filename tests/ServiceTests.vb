@@ -23,7 +23,14 @@ Public Class ServiceTests
     <Fact>
     Public Sub InteractiveStartServesTheSameCalls()
         Using interactive As New ServiceProcess(8182, True)
-            Assert.Equal("1.42", interactive.Proxy.GetVersion(""))
+            Dim remote As mediacontrol.wmremote.WMPControllerService = interactive.Proxy
+            remote.Timeout = 10000
+            Assert.Equal("1.42", remote.GetVersion(""))
+            ' A video opens the playback window, and stopping it closes the window again.
+            remote.PlayerPlayV2("All Video", "", "Harbour Walk")
+            Assert.Equal(3, remote.GetPlayerStatus())
+            remote.PlayerStop()
+            Assert.Equal(1, remote.GetPlayerStatus())
             Assert.True(interactive.Running)
         End Using
     End Sub

@@ -2,7 +2,12 @@
 ''' WMService's forms in this process, on the example library in the working directory.
 ''' </summary>
 Public Class TrayTests
-    Private ReadOnly controller As New WMService.WMPController
+    Private ReadOnly controller As WMService.WMPController
+
+    Public Sub New()
+        StartPlayerThread()
+        controller = New WMService.WMPController
+    End Sub
 
     <Fact>
     Public Sub TrayShowsTheTrackAndItsMenuOpensAboutAndConfigAndExits()
@@ -72,10 +77,10 @@ Public Class TrayTests
         Dim window As WMService.frmMediaPlayback = WMService.WMPController.frmMediaPlayback
         controller.PlayerPlayV2("All Video", "", "Harbour Walk")
         Assert.Equal(3, controller.GetPlayerStatus())
-        Assert.True(window.Visible)
+        Assert.True(WaitFor(Function() window.Visible))
         Assert.True(Member(window, "AxWindowsMediaPlayer1").fullScreen)
         controller.PlayerStop()
         controller.GetPlayerStatus()
-        Assert.False(window.Visible)
+        Assert.True(WaitFor(Function() Not window.Visible))
     End Sub
 End Class

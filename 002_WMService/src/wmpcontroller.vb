@@ -382,14 +382,14 @@ LocalErrorHandler:
             If bolInteractive = True Then
                 If GetPlayerStatus < 2 Or GetPlayerStatus = 10 Then
                     If frmMediaPlayback.Visible = True Then
-                        frmMediaPlayback.Visible = False
+                        ShowPlayback(False)
                     End If
                 End If
 
                 If objPlayer.currentMedia.getItemInfo("MediaType") = "video" Then
                     If GetPlayerStatus > 1 Then
                         If frmMediaPlayback.Visible = False Then
-                            frmMediaPlayback.Visible = True
+                            ShowPlayback(True)
                         End If
                     End If
                 End If
@@ -608,7 +608,7 @@ LocalErrorHandler:
                         WriteDebug("Playing Video " & MediaList, "PlayerPlay()")
                         If bolInteractive = True Then
                             objPlayer.uiMode = "none"
-                            frmMediaPlayback.Visible = True
+                            ShowPlayback(True)
                         End If
                         objTempList = objPlayer.mediaCollection.getByAttribute("MediaType", "video")
                 End Select
@@ -801,6 +801,15 @@ LocalErrorHandler:
 
     End Function
 
+
+    'The playback window belongs to the thread that built it; remote calls come on other threads.
+    Private Sub ShowPlayback(ByVal bolVisible As Boolean)
+        If frmMediaPlayback.InvokeRequired Then
+            frmMediaPlayback.BeginInvoke(New MethodInvoker(Sub() frmMediaPlayback.Visible = bolVisible))
+        Else
+            frmMediaPlayback.Visible = bolVisible
+        End If
+    End Sub
 
     Private Sub WriteDebug(ByVal strDebugInfo As String, ByVal strCallingRoutine As String)
 

@@ -230,14 +230,14 @@ Namespace Microsoft.MediaPlayer.Interop
         End Function
 
         ''' <summary>
-        ''' The distinct non-empty values of an attribute among the media of one type.
+        ''' The distinct values of an attribute among the media of one type.
         ''' </summary>
         Public Function getAttributeStringCollection(ByVal bstrAttribute As String, ByVal bstrMediaType As String) As IWMPStringCollection
             Dim values As New StringCollection
             Dim seen As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
             For Each media As Media In library.AllMedia
                 Dim value As String = media.getItemInfo(bstrAttribute)
-                If String.Equals(media.getItemInfo("MediaType"), bstrMediaType, StringComparison.OrdinalIgnoreCase) AndAlso value <> "" AndAlso seen.Add(value) Then
+                If String.Equals(media.getItemInfo("MediaType"), bstrMediaType, StringComparison.OrdinalIgnoreCase) AndAlso seen.Add(value) Then
                     values.Strings.Add(value)
                 End If
             Next
@@ -383,7 +383,12 @@ Namespace AxMicrosoft.MediaPlayer.Interop
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
         End Sub
 
+        ''' <summary>
+        ''' As the ActiveX host does, the window that holds the player is made here, on the thread
+        ''' that builds the form.
+        ''' </summary>
         Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            CreateHandle()
         End Sub
 
         Public ReadOnly Property versionInfo() As String
