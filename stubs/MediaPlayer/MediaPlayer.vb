@@ -384,11 +384,11 @@ Namespace AxMicrosoft.MediaPlayer.Interop
         End Sub
 
         ''' <summary>
-        ''' As the ActiveX host does, the window that holds the player is made here, on the thread
-        ''' that builds the form.
+        ''' As the ActiveX host does, the window that holds the player, its form's, is made here, on
+        ''' the thread that builds the form.
         ''' </summary>
         Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
-            CreateHandle()
+            Dim hostWindow As IntPtr = If(Parent, Me).Handle
         End Sub
 
         Public ReadOnly Property versionInfo() As String
