@@ -48,6 +48,8 @@ Public Class MySlider
         m_nMin = 0
         m_nMax = 10
         m_nValCur = 0
+        ' Takes no focus, so the keys go to the form.
+        SetStyle(ControlStyles.Selectable, False)
     End Sub
 
     'Override OnPaintBackground events

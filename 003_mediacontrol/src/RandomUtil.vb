@@ -154,6 +154,8 @@ Public Class ImageButton
     Private _pressed As Boolean
 
     Public Sub New()
+        ' Takes no focus, so the keys go to the form.
+        SetStyle(ControlStyles.Selectable, False)
     End Sub
 
     Protected Overloads Overrides Sub OnPaintBackground(ByVal e As PaintEventArgs)
