@@ -5,8 +5,9 @@ Imports System.Reflection
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' WMService's files copied to a folder of their own and started there as a user starts them,
-''' as a service under mono-service or INTERACTIVE, with the client's proxy pointed at it.
+''' WMService's files copied to a folder of their own and started as a user starts them, as a
+''' service under mono-service or INTERACTIVE, from that folder or another, with the client's
+''' proxy pointed at it.
 ''' </summary>
 Public Class ServiceProcess
     Implements IDisposable
@@ -20,15 +21,16 @@ Public Class ServiceProcess
         StartPlayerThread()
     End Sub
 
-    Public Sub New(ByVal port As Integer, ByVal interactive As Boolean, Optional ByVal debug As Boolean = False)
+    Public Sub New(ByVal port As Integer, ByVal interactive As Boolean, Optional ByVal debug As Boolean = False, Optional ByVal workingDirectory As String = Nothing)
         Directory.CreateDirectory(Folder)
         For Each file As String In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory)
             IO.File.Copy(file, Path.Combine(Folder, Path.GetFileName(file)))
         Next
         Dim config As String = Path.Combine(Folder, "WMService.exe.config")
         IO.File.WriteAllText(config, IO.File.ReadAllText(config).Replace("port=""81""", "port=""" & port & """").Replace("""debug"" value=""False""", """debug"" value=""" & debug & """"))
-        Dim start As New ProcessStartInfo(If(interactive, "mono", "mono-service"), If(interactive, "WMService.exe INTERACTIVE", "--no-daemon -l:service.lock WMService.exe"))
-        start.WorkingDirectory = Folder
+        Dim program As String = Path.Combine(Folder, "WMService.exe")
+        Dim start As New ProcessStartInfo(If(interactive, "mono", "mono-service"), If(interactive, program & " INTERACTIVE", "--no-daemon -l:" & Path.Combine(Folder, "service.lock") & " " & program))
+        start.WorkingDirectory = If(workingDirectory, Folder)
         start.UseShellExecute = False
         start.EnvironmentVariables("MONO_IOMAP") = "all"
         host = Process.Start(start)

@@ -7,8 +7,10 @@ Public Class InstallerTests
 
     <Fact>
     Public Sub ServiceInstallWritesTheDescriptionAndUninstallRuns()
+        Dim service As String = "System\\CurrentControlSet\\Services\\" & WMService.WMPService.SVC_NAME
+        Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(service, False)
         Run("mono", InstallUtil & " WMService.exe")
-        Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("System\\CurrentControlSet\\Services\\" & WMService.WMPService.SVC_NAME)
+        Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(service)
             Assert.Equal("Windows Media Control Server", key.GetValue("Description"))
         End Using
         Assert.Contains("OnAfterUninstall", Run("mono", InstallUtil & " /u WMService.exe"))

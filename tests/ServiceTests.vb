@@ -22,13 +22,15 @@ Public Class ServiceTests
 
     <Fact>
     Public Sub InteractiveStartServesTheSameCalls()
-        Using interactive As New ServiceProcess(8182, True)
+        ' Started from another folder, it reads its files from its own.
+        Using interactive As New ServiceProcess(8182, True, workingDirectory:="/")
             Dim remote As mediacontrol.wmremote.WMPControllerService = interactive.Proxy
             remote.Timeout = 10000
             Assert.Equal("1.42", remote.GetVersion(""))
             ' A video opens the playback window, and stopping it closes the window again.
             remote.PlayerPlayV2("All Video", "", "Harbour Walk")
             Assert.Equal(3, remote.GetPlayerStatus())
+            Assert.False(String.IsNullOrEmpty(remote.MediaImage(8, 8)))
             remote.PlayerStop()
             Assert.Equal(1, remote.GetPlayerStatus())
             Assert.True(interactive.Running)
@@ -146,14 +148,16 @@ Public Class ServiceTests
     End Sub
 
     <Fact>
-    Public Sub VolumeChangesOnlyWithinOneTo99()
+    Public Sub VolumeChangesOnlyWithinZeroTo100()
         player.ChangeVol(40)
         Assert.Equal(40, player.GetCurrentVol())
-        player.ChangeVol(100)
-        player.ChangeVol(0)
+        player.ChangeVol(101)
+        player.ChangeVol(-1)
         Assert.Equal(40, player.GetCurrentVol())
-        player.ChangeVol(99)
-        Assert.Equal(99, player.GetCurrentVol())
+        player.ChangeVol(100)
+        Assert.Equal(100, player.GetCurrentVol())
+        player.ChangeVol(0)
+        Assert.Equal(0, player.GetCurrentVol())
     End Sub
 
     <Fact>

@@ -1,5 +1,6 @@
 ''' <summary>
-''' WMService's forms in this process, on the example library in the working directory.
+''' WMService's forms and controller in this process, on the example library in the working
+''' directory.
 ''' </summary>
 Public Class TrayTests
     Private ReadOnly controller As WMService.WMPController
@@ -22,7 +23,7 @@ Public Class TrayTests
                                   about.Close()
                               End Sub)
         menu(1).PerformClick()
-        Assert.Equal("Web Service Version: 1.42|Windows Media Player Version: " & WMService.WMPController.objPlayer.versionInfo & ".42", versions)
+        Assert.Equal("Web Service Version: 1.42|Windows Media Player Version: " & WMService.WMPController.objPlayer.versionInfo, versions)
 
         Dim configShown As Boolean
         WhenShown("frmConfig", Sub(config)
@@ -67,6 +68,14 @@ Public Class TrayTests
             Member(config, "btnClose").PerformClick()
             Assert.Equal("secret", config.ReadSetting("password"))
             Assert.Equal("True", config.ReadSetting("debug"))
+
+            ' A file with a password and no debug key yet reads as off, and unchanged.
+            IO.File.WriteAllText(file, original.Replace("<add key=""debug"" value=""False"" />", "").Replace("""password"" value=""""", """password"" value=""pw"""))
+            config = New WMService.frmConfig
+            config.Show()
+            Assert.False(Member(config, "chkDebug").Checked)
+            Assert.Equal("&Close", Member(config, "btnClose").Text)
+            Member(config, "btnCancel").PerformClick()
         Finally
             IO.File.WriteAllText(file, original)
         End Try
@@ -82,5 +91,21 @@ Public Class TrayTests
         controller.PlayerStop()
         controller.GetPlayerStatus()
         Assert.True(WaitFor(Function() Not window.Visible))
+
+        ' A window of its own shown as a dialog closes, and the dialog returns.
+        Dim dialog As New Thread(
+            Sub()
+                Dim playback As New WMService.frmMediaPlayback
+                AddHandler playback.Shown, Sub() playback.DialogResult = DialogResult.OK
+                playback.ShowDialog()
+            End Sub)
+        dialog.IsBackground = True
+        dialog.Start()
+        Assert.True(dialog.Join(10000))
+    End Sub
+
+    <Fact>
+    Public Sub ListsEndAtTheirLastEntry()
+        Assert.Equal({"All", "Anna Reed", "The Lanterns"}, controller.GetMediaListV2("Artist"))
     End Sub
 End Class

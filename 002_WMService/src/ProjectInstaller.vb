@@ -62,7 +62,7 @@ Imports Microsoft.Win32
             Dim sk As RegistryKey
             sk = Registry.LocalMachine.OpenSubKey("System\\CurrentControlSet\\Services\\" & WMService.WMPService.SVC_NAME, True)
             If sk Is Nothing Then
-                sk = Registry.CurrentUser.CreateSubKey("System\\CurrentControlSet\\Services\\" & WMService.WMPService.SVC_NAME)
+                sk = Registry.LocalMachine.CreateSubKey("System\\CurrentControlSet\\Services\\" & WMService.WMPService.SVC_NAME)
             End If
             If Not (sk Is Nothing) Then
                 sk.SetValue("Description", "Windows Media Control Server")

@@ -84,6 +84,9 @@ Public Class WMPService
         If args.Length = 0 Then
             evt.WriteEntry(SVC_NAME & " service started, dir: " & Directory.GetCurrentDirectory)
         End If
+        ' The service manager starts services in the system folder; the program's files are
+        ' beside it.
+        Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory)
         RemotingConfiguration.Configure("WMService.exe.config")
 
     End Sub

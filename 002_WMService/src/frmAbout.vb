@@ -8,7 +8,7 @@ Public Class frmAbout
         lblService.Text = "Web Service Version: 1.42"
         ' WMPController.objPlayer must be set before this form loads, since its version text is
         ' read here.
-        lblWMPVersion.Text = "Windows Media Player Version: " & WMPController.objPlayer.versionInfo & "." & "42"
+        lblWMPVersion.Text = "Windows Media Player Version: " & WMPController.objPlayer.versionInfo
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click

@@ -18,8 +18,9 @@ Partial Public Class frmConfig
 
     Private Sub frmConfig_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         txtPassword.Text = ReadSetting("password")
-        ' This expects the "True" or "False" text that CStr writes on save.
-        chkDebug.Checked = CBool(ReadSetting("debug"))
+        ' This expects the "True" or "False" text that CStr writes on save; no debug key yet is off.
+        Dim strDebug As String = ReadSetting("debug")
+        chkDebug.Checked = strDebug <> "" AndAlso CBool(strDebug)
         ' Filling the fields above raises both change handlers, so the flag and the button caption
         ' are reset after them.
         Me.Changed = False

@@ -24,12 +24,14 @@ Partial Public Class frmMediaPlayback
 
 
     ''' <summary>
-    ''' Closing is always cancelled and the form is minimized instead, so the player control and its
-    ''' playback survive.
+    ''' A user's close of the window is cancelled and the form is minimized instead, so the player
+    ''' control and its playback survive; a dialog, the program's exit or a shutdown closes it.
     ''' </summary>
-    Protected Overrides Sub OnClosing(ByVal e As CancelEventArgs)
-        e.Cancel = True
-        Me.WindowState = FormWindowState.Minimized
+    Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
+        If e.CloseReason = CloseReason.UserClosing And Not Me.Modal Then
+            e.Cancel = True
+            Me.WindowState = FormWindowState.Minimized
+        End If
     End Sub
 
     Private Sub AxWindowsMediaPlayer1_PlayStateChange(ByVal sender As Object, ByVal e As AxMicrosoft.MediaPlayer.Interop._WMPOCXEvents_PlayStateChangeEvent) Handles AxWindowsMediaPlayer1.PlayStateChange

@@ -9,7 +9,7 @@ Public Class WMPController
     Public Const MajorVersion As String = "1"
     Public Const BuildNumber As String = "42"
 
-    Public Shared bolDebug As Boolean = CBool(System.Configuration.ConfigurationSettings.AppSettings("debug"))
+    Public Shared bolDebug As Boolean = System.Configuration.ConfigurationSettings.AppSettings("debug") <> "" AndAlso CBool(System.Configuration.ConfigurationSettings.AppSettings("debug"))
 
     Public Shared bolInteractive As Boolean = True
 
@@ -42,7 +42,7 @@ Public Class WMPController
     'Convert an Arraylist to String List to outout to Web service.
     Private Function ToStringArray(ByRef List As ArrayList) As String()
         Dim intIndex As Integer
-        Dim ArrayTemp(List.Count) As String
+        Dim ArrayTemp(List.Count - 1) As String
         Dim item As String
 
         For Each item In List
@@ -463,7 +463,7 @@ LocalErrorHandler:
         On Error GoTo LocalErrorHandler
 
         If Not objPlayer Is Nothing Then
-            If intVolume > 0 And intVolume < 100 Then
+            If intVolume >= 0 And intVolume <= 100 Then
                 objPlayer.settings.volume = intVolume
             End If
         End If
@@ -624,7 +624,7 @@ LocalErrorHandler:
                         End If
                     Next
                     WriteDebug("Specific item requested also " & MediaItem, "PlayerPlay()")
-                    objPlayer.Ctlcontrols.playItem(objTempItem)
+                    If Index < objTempList.count Then objPlayer.Ctlcontrols.playItem(objTempItem)
                 End If
             End If
         End If
@@ -682,7 +682,7 @@ LocalErrorHandler:
                         End If
                     Next
                     WriteDebug("Specific item requested also " & MediaItem, "PlayerPlay()")
-                    objPlayer.Ctlcontrols.playItem(objTempItem)
+                    If Index < objTempList.count Then objPlayer.Ctlcontrols.playItem(objTempItem)
                 End If
             End If
         End If
@@ -776,7 +776,9 @@ LocalErrorHandler:
                 WriteDebug("Building image in ", "MediaImage()")
                 objImgTemp2 = New System.Drawing.Bitmap(objImgTemp, New Size(intX, intY))
                 objImgTemp2.Save(objStream, ImageFormat.Jpeg)
-                MediaImage = Convert.ToBase64String(objStream.GetBuffer())
+                objImgTemp2.Dispose()
+                objImgTemp.Dispose()
+                MediaImage = Convert.ToBase64String(objStream.ToArray())
                 WriteDebug("Image sent in ", "MediaImage()")
             End If
         Catch
