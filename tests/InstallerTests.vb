@@ -27,4 +27,18 @@ Public Class InstallerTests
         If withRuntime Then expected.Add(Packages & "netcf.ini")
         Assert.Equal(expected, queued)
     End Sub
+
+    <Fact>
+    Public Sub DeviceWaitTicksLeaveATimerThatIsAlreadyClearedAlone()
+        ' A tick still running when the wait has ended and cleared its timer.
+        Dim installer As New ActiveSyncInstaller.ActiveSyncInstaller
+        Dim cleared As Object = Activator.CreateInstance(GetType(ActiveSyncInstaller.ActiveSyncInstaller).Assembly.GetType("ActiveSyncInstaller.hndTimer"))
+        Environment.SetEnvironmentVariable("RAPI_DEVICE_VERSION", "4.21.1088")
+        Try
+            installer.timerCheckTick(cleared)
+            installer.timerOverideTick(cleared)
+        Finally
+            Environment.SetEnvironmentVariable("RAPI_DEVICE_VERSION", Nothing)
+        End Try
+    End Sub
 End Class

@@ -116,6 +116,7 @@ Imports System.Threading
             Dim pn As New Process
             ConnectToDevice()
             strVersion = GetVersion()
+            UninitDevice()
             ' Paths contain spaces, so each is wrapped in double quotes; several packages are
             ' passed to the application manager separated by spaces.
             strCommand = Chr(34) & "C:\Program Files\Microsoft ActiveSync\PrireRex\Media Control\mediacontrol.ini" & Chr(34)
@@ -183,8 +184,9 @@ Imports System.Threading
         ' GetVersion returns "" on a failed call and Nothing after an exception; both compare
         ' equal to "", so polling continues.
         If strDeviceVersion <> "" Then
-            hndTimerCheck.tmty.Dispose()
-            hndTimerCheck.tmty = Nothing
+            ' Taken and cleared in one step: the waiting thread or a later tick may have cleared it.
+            Dim tmCheck As Timer = Interlocked.Exchange(hndTimerCheck.tmty, Nothing)
+            If Not tmCheck Is Nothing Then tmCheck.Dispose()
 
         End If
 
@@ -193,8 +195,8 @@ Imports System.Threading
 
     Public Sub timerOverideTick(ByVal state As Object)
         Dim hndTimerOveride As hndTimer = CType(state, hndTimer)
-        hndTimerOveride.tmty.Dispose()
-        hndTimerOveride.tmty = Nothing
+        Dim tmOveride As Timer = Interlocked.Exchange(hndTimerOveride.tmty, Nothing)
+        If Not tmOveride Is Nothing Then tmOveride.Dispose()
 
 
     End Sub
