@@ -1,4 +1,5 @@
 Imports System.Diagnostics
+Imports System.Drawing
 Imports mediacontrol
 
 ''' <summary>
@@ -191,6 +192,12 @@ Public Class ClientTests
         Assert.Equal(1, player.GetPlayerStatus())
         Assert.Equal("Disconnected", Shown("lblStateUsurper"))
         Assert.Equal("Connect", Member(client, "MenuConnect").Text)
+
+        ' Disconnect after the server has gone away.
+        Connect()
+        client.remote_player.Url = "http://localhost:1/WMPController.soap"
+        MenuConnect()
+        Assert.Equal("Disconnected", Shown("lblStateUsurper"))
     End Sub
 
     <Fact>
@@ -211,6 +218,14 @@ Public Class ClientTests
             Tick()
             Tick()
             Assert.StartsWith("02:1", Shown("lblTimeUsurper"))
+            ' Ticks with no new time reply between them keep the position.
+            client.bolClgGetCurrentTrackTime = True
+            For tickCount As Integer = 1 To 2
+                SetMember(ClientLibrary, "gbSkipStatus", False)
+                CallMember(client, "Status")
+            Next
+            Assert.StartsWith("02:1", Shown("lblTimeUsurper"))
+            Assert.InRange(CInt(Member(client, "prgTrackTime").Value), 65, 75)
         Finally
             SetMember(ClientLibrary, "gbTrackRemainingDisplay", False)
         End Try
@@ -238,6 +253,24 @@ Public Class ClientTests
         Assert.True(WaitFor(Function() player.GetCurrentTrackName("") = "Northbound"))
         client.ProcessStopButton(Nothing, Nothing)
         Assert.True(WaitFor(Function() player.GetPlayerStatus() = 1))
+    End Sub
+
+    <Fact>
+    Public Sub CaptionedImageButtonKeepsItsPicture()
+        Using red As New Bitmap(20, 20), canvas As New Bitmap(20, 20)
+            Graphics.FromImage(red).Clear(Color.Red)
+            Dim button As New ImageButton With {.Image = red, .PressedImage = red, .DisabledImage = red, .Text = "x", .BackColor = Color.Blue, .Size = New Size(20, 20)}
+            button.DrawToBitmap(canvas, New Rectangle(0, 0, 20, 20))
+            Assert.Equal(Color.Red.ToArgb(), canvas.GetPixel(1, 1).ToArgb())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TextSizeTakesOneLineWhereItFits()
+        Dim util As Type = ClientLibrary.GetNestedType("ControlUtil")
+        Dim oneLine As Size = CallMember(util, "GetSize", "Media Control", 1000, Nothing)
+        Assert.Equal(oneLine, CallMember(util, "GetSize", "Media Control", oneLine.Width + 1, Nothing))
+        Assert.Equal(New Size(oneLine.Width \ 2 + 1, oneLine.Height * 2), CallMember(util, "GetSize", "Media Control", oneLine.Width \ 2 + 1, Nothing))
     End Sub
 
     <Fact>
@@ -278,6 +311,12 @@ Public Class ClientTests
         Member(client, "prgTrackTime").Value = 150
         CallMember(client, "prgTrackTime_StylusUp")
         Assert.InRange(player.GetCurrentTrackTime(), 150, 152)
+
+        ' A volume change whose reply fails, as when the network drops, leaves the client running.
+        client.remote_player.Url = "http://localhost:1/WMPController.soap"
+        Member(client, "prgVol").Value = 20
+        Thread.Sleep(1000)
+        Assert.False(client.IsDisposed)
     End Sub
 
     <Fact>
@@ -319,11 +358,36 @@ Public Class ClientTests
         Assert.Equal({"All", "Anna Reed", "The Lanterns"}, Open(tree, artists))
         Assert.Equal({"Night Drive"}, Open(tree, artists.Nodes(2)))
         Assert.Equal({"Northbound", "Static"}, Open(tree, artists.Nodes(2).Nodes(0)))
+
+        ' Another node selected while a list is on its way: the list goes where it was asked for.
+        Dim albums As TreeNode = view.Nodes(0).Nodes(1)
+        view.SelectedNode = albums
+        view.SelectedNode = artists.Nodes(2)
+        WaitFor(Function()
+                    CallMember(tree, "CallBackTimer_Tick", Nothing, EventArgs.Empty)
+                    Return albums.Nodes.Count > 0 OrElse artists.Nodes(2).Nodes.Count > 1
+                End Function)
+        Assert.Equal(3, albums.Nodes.Count)
+        Assert.Equal(1, artists.Nodes(2).Nodes.Count)
+
+        ' Play stays off on a root with nothing under it yet.
+        view.SelectedNode = artists.Nodes(2).Nodes(0).Nodes(1)
+        view.SelectedNode = view.Nodes(1)
+        Member(tree, "btnPlay").PerformClick()
+        Assert.True(tree.Visible)
+
         view.SelectedNode = artists.Nodes(2).Nodes(0).Nodes(1)
         Member(tree, "btnPlay").PerformClick()
         Assert.Equal("Static", player.GetCurrentTrackName(""))
         Assert.Equal("Night Drive", player.GetCurrentPlayList())
         Assert.False(tree.Visible)
+
+        ' A blank album name is shown as Unknown and played by its blank name.
+        tree.Show()
+        tree.addnode("Unknown", 1, albums)
+        view.SelectedNode = albums.LastNode
+        Member(tree, "btnPlay").PerformClick()
+        Assert.Equal("Harbour Walk", player.GetCurrentTrackName(""))
         tree.Close()
     End Sub
 

@@ -63,8 +63,9 @@ Public Class MySlider
         Dim g As Graphics
 
         'Initialize the offscreen surface
-        If m_bmpOffScreen Is Nothing Then
-            ' Created once, at the first paint, with the client size of that moment.
+        If m_bmpOffScreen Is Nothing OrElse m_bmpOffScreen.Size <> Me.ClientSize Then
+            ' Created at the first paint, and again when the client size has changed.
+            If Not m_bmpOffScreen Is Nothing Then m_bmpOffScreen.Dispose()
             m_bmpOffScreen = New Bitmap(Me.ClientSize.Width, Me.ClientSize.Height)
         End If
         ' Everything is composed here and copied to the screen in one step, since the background
@@ -83,6 +84,7 @@ Public Class MySlider
         PaintSlider(g)
 
         e.Graphics.DrawImage(m_bmpOffScreen, 0, 0)
+        g.Dispose()
     End Sub
 
     'Function: PaintSlider
@@ -123,6 +125,7 @@ Public Class MySlider
             m_bmpSlider.Height, _
             GraphicsUnit.Pixel, _
             ia)
+        ia.Dispose()
 
     End Sub
 

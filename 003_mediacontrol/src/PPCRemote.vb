@@ -243,17 +243,18 @@ Public Class ppcremote
                         End If
 
                         ' Remaining-time display, e.g. Maximum 240 and current 60 shows 180 as
-                        ' "03:00".
+                        ' "03:00". The position itself is kept for the next tick.
+                        Dim intShownTime As Integer = Me.intPubCurrentTime
                         If gbTrackRemainingDisplay Then
-                            Me.intPubCurrentTime = prgTrackTime.Maximum - Me.intPubCurrentTime
+                            intShownTime = prgTrackTime.Maximum - Me.intPubCurrentTime
                         End If
 
 
                         ' The clamp keeps the value passed to CalcTime within the slider range.
-                        If Me.intPubCurrentTime > prgTrackTime.Maximum Then : Me.intPubCurrentTime = prgTrackTime.Maximum : End If
-                        If Me.intPubCurrentTime < prgTrackTime.Minimum Then : Me.intPubCurrentTime = prgTrackTime.Minimum : End If
+                        If intShownTime > prgTrackTime.Maximum Then : intShownTime = prgTrackTime.Maximum : End If
+                        If intShownTime < prgTrackTime.Minimum Then : intShownTime = prgTrackTime.Minimum : End If
 
-                        lblTimeUsurper.Text = CalcTime(Me.intPubCurrentTime)
+                        lblTimeUsurper.Text = CalcTime(intShownTime)
 
 
                     Case PLAYERBUFFERING
@@ -372,10 +373,10 @@ Public Class ppcremote
                 If gbChangedByTimer Then
                     ' Only taken once Status has set gbChangedByTimer, so a reply from before a
                     ' seek does not overwrite the position set in prgTrackTime_StylusUp.
-                    asyncResultIn.intPubCurrentTime = CType(remote_player.EndSetCurrentTrackTime(ar), Integer)
+                    asyncResultIn.intPubCurrentTime = remote_player.EndGetCurrentTrackTime(ar)
                 End If
             Else
-                Dim tmpdummy As Integer = CType(remote_player.EndSetCurrentTrackTime(ar), Integer)
+                Dim tmpdummy As Integer = remote_player.EndGetCurrentTrackTime(ar)
             End If
         Catch
         End Try
@@ -384,6 +385,7 @@ Public Class ppcremote
     End Sub
 
     Private Sub NewTrack(ByVal strCurrentTrack As String)
+        Dim imgPrevious As Image = Me.pbAlbumArt.Image
         Try
             ' The image arrives as Base64 text. An empty or invalid string, or bytes that are not
             ' an image, fall into the Catch and the logo is shown instead.
@@ -397,6 +399,7 @@ Public Class ppcremote
         Catch
             Me.pbAlbumArt.Image = New Bitmap(gstrAppPath + "logo.jpg")
         End Try
+        If Not imgPrevious Is Nothing Then imgPrevious.Dispose()
 
         lblStatusUsurper.Text = strCurrentTrack
         Me.strPubCurrentTrack = strCurrentTrack
@@ -499,21 +502,25 @@ Public Class ppcremote
         If MenuConnect.Text = "Connect" Then
             Connect()
         Else
-            If remote_player.GetPlayerStatus = 3 Then   'if were playing
-                'must ask before stopping
-                Timer1.Enabled = False
-                Dim msgResult As Microsoft.VisualBasic.MsgBoxResult
-                ' 36 is Question (32) plus YesNo (4).
-                msgResult = MsgBox("Do you want to stop the music?", 36, "Media Control")
+            Try
+                If remote_player.GetPlayerStatus = 3 Then   'if were playing
+                    'must ask before stopping
+                    Timer1.Enabled = False
+                    Dim msgResult As Microsoft.VisualBasic.MsgBoxResult
+                    ' 36 is Question (32) plus YesNo (4).
+                    msgResult = MsgBox("Do you want to stop the music?", 36, "Media Control")
 
-                If msgResult = MsgBoxResult.Yes Then
-                    Try
-                        remote_player.PlayerStop()
-                    Catch
-                    End Try
+                    If msgResult = MsgBoxResult.Yes Then
+                        Try
+                            remote_player.PlayerStop()
+                        Catch
+                        End Try
+                    End If
+                    Timer1.Enabled = True
                 End If
-                Timer1.Enabled = True
-            End If
+            Catch
+                ' The server has gone away; there is no music to ask about.
+            End Try
             Call Disconnect()
         End If
     End Sub
@@ -598,7 +605,10 @@ Public Class ppcremote
     End Sub
 
     Public Sub ChangeVol_Complete(ByVal ar As System.IAsyncResult)
-        remote_player.EndChangeVol(ar)
+        Try
+            remote_player.EndChangeVol(ar)
+        Catch
+        End Try
     End Sub
 
     Private Sub prgVol_StylusUp()
@@ -729,7 +739,7 @@ Public Class ppcremote
 
     Public Sub ProcessPlayButton_Complete(ByVal ar As System.IAsyncResult)
         Try
-            remote_player.EndPlayerPlay(ar)
+            remote_player.EndPlayerResume(ar)
         Catch
         End Try
         gbSkipStatus = False

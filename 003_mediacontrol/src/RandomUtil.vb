@@ -50,6 +50,7 @@ Public Class PictureBoxUsurper
             0, 0, _bounds.Width, _bounds.Height, _
             GraphicsUnit.Pixel, _
             ia)
+        ia.Dispose()
     End Sub
 
 End Class
@@ -70,12 +71,12 @@ Public Class LabelUsurper
         _bounds = label.Bounds
         _text = label.Text
         _form = ControlUtil.FindForm(label)
-        AddHandler _form.Paint, AddressOf Paint
-        _form.Controls.Remove(label)
-        ' Colour and font are read from the control object itself, which stays usable after
-        ' removal from the form.
+        ' Colour and font are read before removal, while the label still inherits them from the
+        ' form.
         _foreColor = label.ForeColor
         _font = label.Font
+        AddHandler _form.Paint, AddressOf Paint
+        _form.Controls.Remove(label)
     End Sub
 
     Protected Sub OnPaintBackground(ByVal e As PaintEventArgs)
@@ -128,12 +129,14 @@ Public Class LabelUsurper
             ' CInt rounds, and one pixel is added: a measured width of 12.6 becomes 14.
             Dim rect As Rectangle = ControlUtil.GetAlignedRectangle(_bounds, CInt(size.Width) + 1, CInt(size.Height), MyContentAlignment.MiddleLeft)
 
+            Dim brush As New SolidBrush(_foreColor)
             e.Graphics.DrawString( _
                 _text, _
                 _font, _
-                New SolidBrush(_foreColor), _
+                brush, _
                 rect.X, _
                 rect.Y)
+            brush.Dispose()
         End If
     End Sub
 
@@ -182,9 +185,10 @@ Public Class ImageButton
             e.Graphics.DrawImage(image, 0, 0)
 
             'Fill in the area to the right of, or below, the image
+            Dim backBrush As New SolidBrush(Me.BackColor)
             If _image.Width < Me.ClientSize.Width Then
                 e.Graphics.FillRectangle( _
-                    New SolidBrush(Me.BackColor), _
+                    backBrush, _
                     _image.Width, _
                     0, _
                     Me.ClientSize.Width - _image.Width, _
@@ -193,12 +197,13 @@ Public Class ImageButton
 
             If _image.Height < Me.ClientSize.Height Then
                 e.Graphics.FillRectangle( _
-                    New SolidBrush(Me.BackColor), _
+                    backBrush, _
                     0, _
                     _image.Height, _
                     Me.ClientSize.Width, _
                     Me.ClientSize.Height - _image.Height)
             End If
+            backBrush.Dispose()
 
         Else
             'Fill in the background; OnPaintBckground does nothing
@@ -211,15 +216,14 @@ Public Class ImageButton
             Dim font As Font = New Font("Arial", 9, FontStyle.Regular)
             Dim size As SizeF = e.Graphics.MeasureString(Me.Text, font)
             Dim rect As Rectangle = ControlUtil.GetAlignedRectangle(Me.ClientRectangle, CInt(size.Width) + 1, CInt(size.Height), MyContentAlignment.MiddleCenter)
-            ' When Text is set, this Clear replaces the picture, so a captioned button shows its
-            ' text on BackColor only.
-            e.Graphics.Clear(Me.BackColor)
+            ' The caption is drawn over the picture, or over BackColor when there is none.
             e.Graphics.DrawString( _
                 Me.Text, _
                 font, _
-                New SolidBrush(Color.Black), _
+                Brushes.Black, _
                 rect.X, _
                 rect.Y)
+            font.Dispose()
         End If
 
 

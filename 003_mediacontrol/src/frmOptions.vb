@@ -94,7 +94,7 @@ Public Class frmOptions
             End If
             btnSave.Enabled = False
         Else
-            btnSave.Enabled = True
+            If CheckSaveOK() Then btnSave.Enabled = True
         End If
 
     End Sub
@@ -149,7 +149,7 @@ Public Class frmOptions
     Private Sub chkTrackRemaining_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkTrackRemaining.CheckStateChanged
         ' The global changes at once, before any save.
         gbTrackRemainingDisplay = chkTrackRemaining.Checked
-        btnSave.Enabled = True
+        If CheckSaveOK() Then btnSave.Enabled = True
     End Sub
 
     Private Sub txtPassword_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtPassword.TextChanged

@@ -23,6 +23,7 @@ Public Class frmTreeMedia
     End Sub
 
     Dim MediaList() As String
+    Dim FetchNode As TreeNode
     Public CallBackState As Integer = -1
     Public remote_player As wmremote.WMPControllerService
     Public intImage As Integer
@@ -92,6 +93,7 @@ Public Class frmTreeMedia
             intImage = 4
         End If
 
+        FetchNode = tvMediaList.SelectedNode
         remote_player.BeginGetMediaItems(strMediaType, strMediaList, strMediaScope, AddressOf GetMediaItems_Complete, Me)
         library.ShowWaitCursor(False)
 
@@ -154,6 +156,7 @@ Public Class frmTreeMedia
 
         ShowStatus("Fetching...")
 
+        FetchNode = tvMediaList.SelectedNode
         remote_player.BeginGetMediaListV2(gMediaType, AddressOf GetMediaList_Complete, Me)
         library.ShowWaitCursor(False)
 
@@ -188,10 +191,8 @@ Public Class frmTreeMedia
 
     Private Sub CallBackTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles CallBackTimer.Tick
 
-        'Flag the variable since we are reading this from another thread (not multithread safe)
-        Dim intState As Object = CallBackState
-        'Create a temporary variable so the state doesn't change because of another operation
-        CallBackState = -1
+        'Read and reset the state in one step, since the callback sets it from another thread
+        Dim intState As Object = Interlocked.Exchange(CallBackState, -1)
         ' Every tick clears the status, so "Fetching..." is shown only until the next tick.
         ShowStatus("")
 
@@ -215,14 +216,14 @@ Public Class frmTreeMedia
 
                     For Each strMedia In MediaList
                         If strMedia <> "[Empty]" Then
-                            ' Results go under whichever node is selected when this tick runs.
-                            ' intImage is whatever the latest request set.
-                            addnode(strMedia, intImage, tvMediaList.SelectedNode)
+                            ' Results go under the node they were asked for. intImage is whatever
+                            ' the latest request set.
+                            addnode(strMedia, intImage, FetchNode)
                         End If
                         pbStatus.Value = pbStatus.Value + 1
                     Next
 
-                    tvMediaList.SelectedNode.Expand()
+                    FetchNode.Expand()
                     ShowStatus("")
                     tvMediaList.EndUpdate()
 
@@ -256,13 +257,13 @@ Public Class frmTreeMedia
         Select Case tvMediaList.SelectedNode.ImageIndex
             Case 1
 
-                remote_player.PlayerPlayV2("Album", tvMediaList.SelectedNode.Text, "")
+                remote_player.PlayerPlayV2("Album", strTemp1, "")
 
             Case 3
-                remote_player.PlayerPlayV2(strTemp, tvMediaList.SelectedNode.Text, "")
+                remote_player.PlayerPlayV2(strTemp, strTemp1, "")
 
             Case 2
-                remote_player.PlayerPlayV2(strTemp, tvMediaList.SelectedNode.Text, "")
+                remote_player.PlayerPlayV2(strTemp, strTemp1, "")
 
             Case 5
                 If strTemp1 <> "All Video" Then
@@ -270,7 +271,7 @@ Public Class frmTreeMedia
                 End If
 
             Case 0, 6
-                remote_player.PlayerPlayV2(strTemp, tvMediaList.SelectedNode.Text, "")
+                remote_player.PlayerPlayV2(strTemp, strTemp1, "")
 
 
             Case 4
@@ -301,7 +302,7 @@ Public Class frmTreeMedia
                     strMediaType = "Auto Playlists"
                 End If
 
-                remote_player.PlayerPlayV2(strMediaType, tvMediaList.SelectedNode.Parent.Text, tvMediaList.SelectedNode.Text)
+                remote_player.PlayerPlayV2(strMediaType, tvMediaList.SelectedNode.Parent.Text, strTemp1)
 
         End Select
 
@@ -321,6 +322,7 @@ Public Class frmTreeMedia
             If tvMediaList.SelectedNode.GetNodeCount(True) = 0 Then
 
                 If tvMediaList.SelectedNode.Parent Is Nothing Then
+                    btnPlay.Enabled = False
                     GetMedia(tvMediaList.SelectedNode.Text)
 
                 ElseIf tvMediaList.SelectedNode.Parent.Text = "All Music" Then

@@ -120,12 +120,13 @@ Module library
          ByVal fontSourceControl As Windows.Forms.Control) As Size
             Dim temp As New Bitmap(1, 1)
             Dim g As Graphics = Graphics.FromImage(temp)
+            Dim font As New Font("arial", 10, FontStyle.Regular)
             Dim oneLineSize As Drawing.SizeF = _
-             g.MeasureString(_text, New Font("arial", 10, FontStyle.Regular))
-            ' The division is floating point and is rounded to Integer. 150 px in a 100 px width
-            ' gives 2 lines. A maxWidth of zero overflows the conversion.
+             g.MeasureString(_text, font)
+            ' Whole lines: 60 px in a 100 px width is 1 line, 150 px gives 2. A maxWidth of zero
+            ' throws.
             Dim totalLines As Integer = _
-               (CInt(oneLineSize.Width) / maxWidth) + 1
+               (CInt(oneLineSize.Width) \ maxWidth) + 1
 
             Dim result As Size
 
@@ -136,6 +137,8 @@ Module library
             End If
 
             g.Dispose()
+            font.Dispose()
+            temp.Dispose()
             Return result
         End Function
 

@@ -446,7 +446,7 @@ Namespace AxMicrosoft.MediaPlayer.Interop
         End Property
 
         ''' <summary>
-        ''' Setting a playlist starts playing its first item.
+        ''' Setting a playlist starts playing its first item; an empty one stops the player.
         ''' </summary>
         Public Property currentPlaylist() As Microsoft.MediaPlayer.Interop.IWMPPlaylist
             Get
@@ -457,6 +457,7 @@ Namespace AxMicrosoft.MediaPlayer.Interop
                     _playlist = value
                 End SyncLock
                 MoveTo(0)
+                If value IsNot Nothing AndAlso value.count = 0 Then StopPlaying()
             End Set
         End Property
 
