@@ -149,25 +149,25 @@ Imports System.Threading
 
                 ' Handles are filled after the timers start; the first tick comes at least 1000 ms
                 ' later.
-                hndTimerCheck.tmty = timerCheck
-                hndTimerOveride.tmty = timerOveride
+                hndTimerCheck.tmTimer = timerCheck
+                hndTimerOveride.tmTimer = timerOveride
 
                 ' Waits until either timer clears its handle: the check tick does so once a
                 ' version is read (polled every 1000 ms), the override tick after 5000 ms, so the
                 ' wait lasts at most about 5 seconds. Sleep(0) only yields the time slice.
-                While hndTimerOveride.tmty Is Nothing = False And hndTimerCheck.tmty Is Nothing = False
+                While hndTimerOveride.tmTimer Is Nothing = False And hndTimerCheck.tmTimer Is Nothing = False
                     Thread.Sleep(0)
                 End While
                 Try
                     ' The tick callback may already have disposed and cleared this handle, so the
                     ' Dispose call can throw on Nothing; the Try absorbs that.
-                    hndTimerCheck.tmty.Dispose()
-                    hndTimerCheck.tmty = Nothing
+                    hndTimerCheck.tmTimer.Dispose()
+                    hndTimerCheck.tmTimer = Nothing
                 Catch
                 End Try
                 Try
-                    hndTimerOveride.tmty.Dispose()
-                    hndTimerOveride.tmty = Nothing
+                    hndTimerOveride.tmTimer.Dispose()
+                    hndTimerOveride.tmTimer = Nothing
                 Catch
                 End Try
 
@@ -185,7 +185,7 @@ Imports System.Threading
         ' equal to "", so polling continues.
         If strDeviceVersion <> "" Then
             ' Taken and cleared in one step: the waiting thread or a later tick may have cleared it.
-            Dim tmCheck As Timer = Interlocked.Exchange(hndTimerCheck.tmty, Nothing)
+            Dim tmCheck As Timer = Interlocked.Exchange(hndTimerCheck.tmTimer, Nothing)
             If Not tmCheck Is Nothing Then tmCheck.Dispose()
 
         End If
@@ -195,7 +195,7 @@ Imports System.Threading
 
     Public Sub timerOverideTick(ByVal state As Object)
         Dim hndTimerOveride As hndTimer = CType(state, hndTimer)
-        Dim tmOveride As Timer = Interlocked.Exchange(hndTimerOveride.tmty, Nothing)
+        Dim tmOveride As Timer = Interlocked.Exchange(hndTimerOveride.tmTimer, Nothing)
         If Not tmOveride Is Nothing Then tmOveride.Dispose()
 
 
@@ -266,5 +266,5 @@ End Class
 ''' Shared holder lets a callback clear the timer reference that the waiting loop watches.
 ''' </summary>
 Class hndTimer
-    Public tmty As System.Threading.Timer
+    Public tmTimer As System.Threading.Timer
 End Class
