@@ -5,7 +5,7 @@ Public Class frmAbout
     ''' </summary>
     Private Sub frmAbout_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Put version in label
-        lblService.Text = "Web Service Version: 1.42"
+        lblService.Text = "Web Service Version: " & WMPController.MajorVersion & "." & WMPController.BuildNumber
         ' WMPController.objPlayer must be set before this form loads, since its version text is
         ' read here.
         lblWMPVersion.Text = "Windows Media Player Version: " & WMPController.objPlayer.versionInfo

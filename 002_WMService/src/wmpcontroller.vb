@@ -67,7 +67,7 @@ Public Class WMPController
         Dim mySongList As Microsoft.MediaPlayer.Interop.IWMPPlaylist
         Dim myPlaylists As Microsoft.MediaPlayer.Interop.IWMPPlaylistArray
         Dim myCollection As Microsoft.MediaPlayer.Interop.IWMPStringCollection
-        Dim i, ii As Integer
+        Dim i As Integer
 
         Select Case MediaType
             Case "My Playlists"
@@ -86,7 +86,7 @@ Public Class WMPController
                         End If
                         WriteDebug("Added PlayList" & mySongList.name, "GetMediaList()")
                     Catch
-                        WriteDebug("Corrupt PlayList (" & Val(i) & ") detected", "GetMediaList()")
+                        WriteDebug("Corrupt PlayList (" & i & ") detected", "GetMediaList()")
                     End Try
                 Next
             Case "Auto Playlists"
@@ -105,7 +105,7 @@ Public Class WMPController
                         End If
                         WriteDebug("Added PlayList" & mySongList.name, "GetMediaList()")
                     Catch
-                        WriteDebug("Corrupt PlayList (" & Val(i) & ") detected", "GetMediaList()")
+                        WriteDebug("Corrupt PlayList (" & i & ") detected", "GetMediaList()")
                     End Try
                 Next
             Case "Artist"
@@ -133,7 +133,7 @@ Public Class WMPController
                         ArrayTemp.Add(mySongList.Item(i).name)
                         WriteDebug("Added PlayList" + mySongList.Item(i).name, "GetMediaList()")
                     Catch
-                        WriteDebug("Corrupt Video (" & Val(i) & ") detected", "GetMediaList()")
+                        WriteDebug("Corrupt Video (" & i & ") detected", "GetMediaList()")
                     End Try
                 Next
             Case Else
@@ -174,7 +174,7 @@ Public Class WMPController
                         End If
                         WriteDebug("Added PlayList" & mySongList.name, "GetMediaList()")
                     Catch
-                        WriteDebug("Corrupt PlayList (" & Val(i) & ") detected", "GetMediaList()")
+                        WriteDebug("Corrupt PlayList (" & i & ") detected", "GetMediaList()")
                     End Try
                 Next
             Case "Artists"
@@ -202,7 +202,7 @@ Public Class WMPController
                         ArrayTemp.Add(mySongList.Item(i).name)
                         WriteDebug("Added PlayList" & mySongList.Item(i).name, "GetMediaList()")
                     Catch
-                        WriteDebug("Corrupt Video (" & Val(i) & ") detected", "GetMediaList()")
+                        WriteDebug("Corrupt Video (" & i & ") detected", "GetMediaList()")
                     End Try
                 Next
             Case Else
@@ -380,14 +380,14 @@ LocalErrorHandler:
             WriteDebug("Calling WMPController.objPlayer.playState", "GetPlayerStaus()")
             GetPlayerStatus = CInt(objPlayer.playState)
             If bolInteractive = True Then
-                If GetPlayerStatus < 2 Or GetPlayerStatus = 10 Then
+                If GetPlayerStatus < Microsoft.MediaPlayer.Interop.WMPPlayState.wmppsPaused Or GetPlayerStatus = Microsoft.MediaPlayer.Interop.WMPPlayState.wmppsReady Then
                     If frmMediaPlayback.Visible = True Then
                         ShowPlayback(False)
                     End If
                 End If
 
                 If objPlayer.currentMedia.getItemInfo("MediaType") = "video" Then
-                    If GetPlayerStatus > 1 Then
+                    If GetPlayerStatus > Microsoft.MediaPlayer.Interop.WMPPlayState.wmppsStopped Then
                         If frmMediaPlayback.Visible = False Then
                             ShowPlayback(True)
                         End If
@@ -575,7 +575,7 @@ LocalErrorHandler:
         Dim objTempLists As Microsoft.MediaPlayer.Interop.IWMPPlaylistArray
         Dim objTempItem As Microsoft.MediaPlayer.Interop.IWMPMedia
 
-        Dim Index, IndexMax As Integer
+        Dim Index As Integer
 
         If Not objPlayer Is Nothing Then
             If MediaList = "All" Then
@@ -643,7 +643,7 @@ LocalErrorHandler:
         Dim objTempLists As Microsoft.MediaPlayer.Interop.IWMPPlaylistArray
         Dim objTempItem As Microsoft.MediaPlayer.Interop.IWMPMedia
 
-        Dim Index, IndexMax As Integer
+        Dim Index As Integer
 
         If Not objPlayer Is Nothing Then
             If MediaList = "All" Then
