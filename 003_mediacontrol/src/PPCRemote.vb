@@ -283,7 +283,7 @@ Public Class ppcremote
                     Case Else
                         Call ShowWaitCursor(False)
                         ' Unrecognised status codes are shown as their number.
-                        lblStatus.Text = CStr(Val(Me.intPubStatus))
+                        lblStatus.Text = CStr(Me.intPubStatus)
                 End Select
 
             Catch
@@ -325,7 +325,7 @@ Public Class ppcremote
             If gbSkipStatus = False Then
                 asyncResultIn.intPubStatus = remote_player.EndGetPlayerStatus(ar)
             Else
-                Dim intDummy As Integer = remote_player.EndGetPlayerStatus(ar)
+                remote_player.EndGetPlayerStatus(ar)
             End If
         Catch
         End Try
@@ -376,7 +376,7 @@ Public Class ppcremote
                     asyncResultIn.intPubCurrentTime = remote_player.EndGetCurrentTrackTime(ar)
                 End If
             Else
-                Dim tmpdummy As Integer = remote_player.EndGetCurrentTrackTime(ar)
+                remote_player.EndGetCurrentTrackTime(ar)
             End If
         Catch
         End Try
@@ -503,7 +503,7 @@ Public Class ppcremote
             Connect()
         Else
             Try
-                If remote_player.GetPlayerStatus = 3 Then   'if were playing
+                If remote_player.GetPlayerStatus = PLAYERPLAYING Then   'if were playing
                     'must ask before stopping
                     Timer1.Enabled = False
                     Dim msgResult As Microsoft.VisualBasic.MsgBoxResult
@@ -841,7 +841,7 @@ Public Class ppcremote
         ' created.
         Try
             If gbolConnected = True Then
-                If remote_player.GetPlayerStatus = 3 Then   'if were playing
+                If remote_player.GetPlayerStatus = PLAYERPLAYING Then   'if were playing
                     'must ask before stopping
                     Timer1.Enabled = False
                     Dim msgResult As Microsoft.VisualBasic.MsgBoxResult

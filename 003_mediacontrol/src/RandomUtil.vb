@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports System.Drawing
 
 Imports System.Resources
-Imports library
+Imports mediacontrol.library
 
 ''' <summary>
 ''' Paints a PictureBox's image straight onto its form at the same bounds and removes the PictureBox

@@ -54,17 +54,17 @@ Public Class frmTreeMedia
 
             tvMediaList.ImageList = ImageList
 
-            addnode("All Music", 4, Nothing)
-            addnode("My Playlists", 0, Nothing)
+            addnode("All Music", conMusic, Nothing)
+            addnode("My Playlists", conPlaylist, Nothing)
             If library.gbAutoPlaylistOn = True Then
-                addnode("Auto Playlists", 6, Nothing) 
+                addnode("Auto Playlists", conAutoPlaylist, Nothing) 
             End If
-            addnode("All Video", 5, Nothing)
+            addnode("All Video", conVideo, Nothing)
             ' Nodes(0) is always "All Music" because it is added first. The later roots shift when
             ' Auto Playlists is present.
-            addnode("Artist", 2, tvMediaList.Nodes(0))
-            addnode("Album", 1, tvMediaList.Nodes(0))
-            addnode("Genre", 3, tvMediaList.Nodes(0))
+            addnode("Artist", conArtist, tvMediaList.Nodes(0))
+            addnode("Album", conAlbum, tvMediaList.Nodes(0))
+            addnode("Genre", conGenre, tvMediaList.Nodes(0))
 
         Catch
         End Try
@@ -88,9 +88,9 @@ Public Class frmTreeMedia
         ' An ArtistAlbum request returns albums, so its children get the album icon. Every other
         ' item list gets the track icon.
         If strMediaType = "ArtistAlbum" Then
-            intImage = 1
+            intImage = conAlbum
         Else
-            intImage = 4
+            intImage = conMusic
         End If
 
         FetchNode = tvMediaList.SelectedNode
@@ -130,25 +130,21 @@ Public Class frmTreeMedia
 
     Public Sub GetMedia(ByVal strTemp As String)
   
-        Dim strTemp1 As String
-
         library.ShowWaitCursor(True)
 
-        strTemp1 = strTemp
-
-        Select Case strTemp1
+        Select Case strTemp
             Case "My Playlists"
-                intImage = 0
+                intImage = conPlaylist
             Case "Auto Playlists"
-                intImage = 6
+                intImage = conAutoPlaylist
             Case "Artist"
-                intImage = 2
+                intImage = conArtist
             Case "Album"
-                intImage = 1
+                intImage = conAlbum
             Case "Genre"
-                intImage = 3
+                intImage = conGenre
             Case "All Video"
-                intImage = 5
+                intImage = conVideo
         End Select
 
         ' The root or category text doubles as the media type sent to the host.
@@ -192,7 +188,7 @@ Public Class frmTreeMedia
     Private Sub CallBackTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles CallBackTimer.Tick
 
         'Read and reset the state in one step, since the callback sets it from another thread
-        Dim intState As Object = Interlocked.Exchange(CallBackState, -1)
+        Dim intState As Integer = Interlocked.Exchange(CallBackState, -1)
         ' Every tick clears the status, so "Fetching..." is shown only until the next tick.
         ShowStatus("")
 
@@ -202,7 +198,6 @@ Public Class frmTreeMedia
 
                 If Not MediaList Is Nothing Then
                     Dim strMedia As String
-                    Dim intCount As Integer
 
                     ShowStatus("Loading...")
                     tvMediaList.BeginUpdate()
@@ -255,26 +250,26 @@ Public Class frmTreeMedia
         End If
 
         Select Case tvMediaList.SelectedNode.ImageIndex
-            Case 1
+            Case conAlbum
 
                 remote_player.PlayerPlayV2("Album", strTemp1, "")
 
-            Case 3
+            Case conGenre
                 remote_player.PlayerPlayV2(strTemp, strTemp1, "")
 
-            Case 2
+            Case conArtist
                 remote_player.PlayerPlayV2(strTemp, strTemp1, "")
 
-            Case 5
+            Case conVideo
                 If strTemp1 <> "All Video" Then
                      remote_player.PlayerPlayV2(strTemp, "", strTemp1)
                 End If
 
-            Case 0, 6
+            Case conPlaylist, conAutoPlaylist
                 remote_player.PlayerPlayV2(strTemp, strTemp1, "")
 
 
-            Case 4
+            Case conMusic
 
                 Dim intImage As Integer
                 Dim strMediaType As String = ""
@@ -282,23 +277,23 @@ Public Class frmTreeMedia
                 ' A track's parent icon gives the list type, and the parent text names the list.
                 intImage = tvMediaList.SelectedNode.Parent.ImageIndex
 
-                If intImage = 1 Then
+                If intImage = conAlbum Then
                     strMediaType = "Album"
                 End If
 
-                If intImage = 2 Then
+                If intImage = conArtist Then
                     strMediaType = "Artist"
                 End If
 
-                If intImage = 3 Then
+                If intImage = conGenre Then
                     strMediaType = "Genre"
                 End If
 
-                If intImage = 0 Then
+                If intImage = conPlaylist Then
                     strMediaType = "My Playlists"
                 End If
 
-                If intImage = 6 Then
+                If intImage = conAutoPlaylist Then
                     strMediaType = "Auto Playlists"
                 End If
 
@@ -336,34 +331,34 @@ Public Class frmTreeMedia
 
                     Select Case tvMediaList.SelectedNode.ImageIndex
 
-                        Case 1
+                        Case conAlbum
                             btnPlay.Enabled = True
                             ' An album under an artist is fetched within that artist's scope.
-                            If tvMediaList.SelectedNode.Parent.ImageIndex = 2 Then
+                            If tvMediaList.SelectedNode.Parent.ImageIndex = conArtist Then
                                 GetMediaItems("Album", tvMediaList.SelectedNode.Text, tvMediaList.SelectedNode.Parent.Text)
                             Else
                                 GetMediaItems("Album", tvMediaList.SelectedNode.Text, "")
                             End If
 
-                        Case 2
+                        Case conArtist
                             btnPlay.Enabled = True
                             GetMediaItems("ArtistAlbum", tvMediaList.SelectedNode.Text, "")
 
-                        Case 3
+                        Case conGenre
                             btnPlay.Enabled = True
 
                             GetMediaItems("Genre", tvMediaList.SelectedNode.Text, "")
 
-                        Case 0
+                        Case conPlaylist
                             GetMediaItems("PlayList", tvMediaList.SelectedNode.Text, "")
                             btnPlay.Enabled = True
-                        Case 6
+                        Case conAutoPlaylist
                             GetMediaItems("PlayList", tvMediaList.SelectedNode.Text, "")
                             btnPlay.Enabled = True
-                        Case 5
+                        Case conVideo
                             btnPlay.Enabled = True
 
-                        Case 4
+                        Case conMusic
 
                             btnPlay.Enabled = True
 
