@@ -21,9 +21,15 @@ mkdir -p "/Program Files/Microsoft ActiveSync"
 cp stubs/CEAPPMGR/bin/Debug/net48/CEAPPMGR.exe "/Program Files/Microsoft ActiveSync/CEAPPMGR.EXE"
 
 nuget=$(dotnet nuget locals global-packages --list | sed 's/^global-packages: //')
+xunit() {
+    MONO_IOMAP=all xvfb-run -a mono "$nuget/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" Tests.dll -noshadow "$@"
+}
 cd tests/bin/Debug/net48
-MONO_IOMAP=all xvfb-run -a mono "$nuget/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" Tests.dll -noshadow | tee ../test.log
+# The tray's tests run WMService's forms on a second thread, as the tray program does. Mono's X11
+# forms on two threads can wait for ever on an event that the other thread took, so the client's
+# forms are tested in a process without that thread.
+xunit -class Tests.TrayTests | tee ../test.log
+xunit -noclass Tests.TrayTests | tee -a ../test.log
 sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/\1 \2 \3 \4/p' ../test.log |
-    while read -r total errors failed skipped; do
-        echo "$((total - errors - failed - skipped)) passed, $((errors + failed)) failed, $skipped skipped"
-    done
+    awk '{ passed += $1 - $2 - $3 - $4; failed += $2 + $3; skipped += $4 }
+        END { print passed " passed, " failed " failed, " skipped " skipped" }'

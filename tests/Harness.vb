@@ -16,11 +16,6 @@ Public Class ServiceProcess
     Public ReadOnly Proxy As New mediacontrol.wmremote.WMPControllerService
     Private ReadOnly host As Process
 
-
-    Shared Sub New()
-        StartPlayerThread()
-    End Sub
-
     Public Sub New(ByVal port As Integer, ByVal interactive As Boolean, Optional ByVal debug As Boolean = False, Optional ByVal workingDirectory As String = Nothing)
         Directory.CreateDirectory(Folder)
         For Each file As String In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory)
@@ -87,7 +82,8 @@ Public Module Harness
     ''' <summary>
     ''' As in the tray program, WMPController is first built on a thread that then runs a message
     ''' loop for its playback window. This comes before any SOAP client runs here, since after one
-    ''' Mono's ConfigurationSettings reads no appSettings in this process.
+    ''' Mono's ConfigurationSettings reads no appSettings in this process, so the tests that build
+    ''' WMService's controller here run in a process of their own.
     ''' </summary>
     Public Sub StartPlayerThread()
         If playerThread IsNot Nothing Then Return
